@@ -36,7 +36,7 @@ Public Class Form1
             FTP_URL = RK.GetValue("FTP_URL")
             FTP_USER = RK.GetValue("FTP_USER")
             PASS = RK.GetValue("FTP_PASSWORD")
-            FTP_PASSWORD = DC_password(PASS, "PASSWORD_KEY_PLACEHOLDER")
+            FTP_PASSWORD = DC_password(PASS, "a1b2c3d4e5f6g7")
             RK.Close()
 
             '   SQL 接続文字列設定

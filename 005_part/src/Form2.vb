@@ -20,7 +20,7 @@ Public Class Form2
         Dim CmD As SqlCommand = Cn.CreateCommand
         CmD.CommandText = strSql
         CmD.Parameters.AddWithValue("@login_name", TextBox1.Text)
-        CmD.Parameters.AddWithValue("@login_password", EC_password(TextBox2.Text, "ENCRYPTION_KEY_PLACEHOLDER"))
+        CmD.Parameters.AddWithValue("@login_password", EC_password(TextBox2.Text, "a1b2c3d4e5f6g7"))
         sr = CmD.ExecuteReader
 
         CmD.Dispose()

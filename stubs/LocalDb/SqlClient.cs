@@ -1,0 +1,136 @@
+// Stand-in for SQL Server LocalDB, which does not run on this platform. It declares the
+// System.Data.SqlClient members that the six programs call and hands them on to SQLite
+// (Mono.Data.Sqlite). The file named by AttachDbFilename is opened as a SQLite database.
+using System;
+using System.Collections.Generic;
+using System.Text;
+using System.Text.RegularExpressions;
+using Mono.Data.Sqlite;
+
+namespace System.Data.SqlClient
+{
+    public class SqlConnection : IDisposable
+    {
+        internal SqliteConnection Inner;
+
+        public string ConnectionString { get; set; } = "";
+
+        public void Open()
+        {
+            if (Inner != null)
+                throw new InvalidOperationException("The connection was not closed. The connection's current state is open.");
+            var file = Regex.Match(ConnectionString, @"AttachDbFilename\s*=\s*([^;]*)", RegexOptions.IgnoreCase).Groups[1].Value.Trim();
+            if (!IO.File.Exists(file))
+                throw new Exception("An attempt to attach an auto-named database for file " + file + " failed. The file does not exist.");
+            var cn = new SqliteConnection("Data Source=" + file + ";FailIfMissing=True");
+            try
+            {
+                cn.Open();
+                using (var check = cn.CreateCommand())
+                {
+                    check.CommandText = "PRAGMA journal_mode=WAL; PRAGMA busy_timeout=30000; SELECT COUNT(*) FROM sqlite_master";
+                    check.ExecuteScalar();
+                }
+            }
+            catch (SqliteException ex)
+            {
+                cn.Dispose();
+                throw new Exception("The database " + file + " cannot be opened: " + ex.Message, ex);
+            }
+            Inner = cn;
+        }
+
+        public void Close()
+        {
+            if (Inner == null) return;
+            Inner.Dispose();
+            Inner = null;
+        }
+
+        // The given code disposes the shared connection and then opens it again.
+        public void Dispose() => Close();
+
+        public SqlCommand CreateCommand() => new SqlCommand { Connection = this };
+    }
+
+    public class SqlParameterCollection
+    {
+        internal readonly List<KeyValuePair<string, object>> Items = new List<KeyValuePair<string, object>>();
+
+        public void AddWithValue(string parameterName, object value) =>
+            Items.Add(new KeyValuePair<string, object>(parameterName, value ?? DBNull.Value));
+
+        public void Clear() => Items.Clear();
+    }
+
+    public class SqlCommand : IDisposable
+    {
+        public SqlConnection Connection { get; set; }
+        public string CommandText { get; set; } = "";
+        public SqlParameterCollection Parameters { get; } = new SqlParameterCollection();
+
+        static SqlCommand() => SqliteFunction.RegisterFunction(typeof(NewId));
+
+        SqliteCommand Build()
+        {
+            if (Connection?.Inner == null)
+                throw new InvalidOperationException("ExecuteReader requires an open and available Connection.");
+            var sql = ToSqlite(CommandText);
+            var cmd = Connection.Inner.CreateCommand();
+            cmd.CommandText = sql;
+            foreach (var p in Parameters.Items)
+                if (Regex.IsMatch(sql, Regex.Escape(p.Key) + @"\b"))
+                    cmd.Parameters.AddWithValue(p.Key, p.Value);
+            return cmd;
+        }
+
+        public SqlDataReader ExecuteReader() => new SqlDataReader(Build().ExecuteReader());
+
+        public int ExecuteNonQuery()
+        {
+            using (var cmd = Build())
+                return cmd.ExecuteNonQuery();
+        }
+
+        // The given code disposes commands and then sets a new CommandText on them.
+        public void Dispose() { }
+
+        // SQLite has no N'...' literals: outside quotes, N' becomes '.
+        static string ToSqlite(string sql)
+        {
+            var sb = new StringBuilder(sql.Length);
+            bool quoted = false;
+            for (int i = 0; i < sql.Length; i++)
+            {
+                char c = sql[i];
+                if (c == '\'') quoted = !quoted;
+                else if (!quoted && (c == 'N' || c == 'n') && i + 1 < sql.Length && sql[i + 1] == '\''
+                         && (i == 0 || !(char.IsLetterOrDigit(sql[i - 1]) || sql[i - 1] == '_')))
+                    continue;
+                sb.Append(c);
+            }
+            return sb.ToString();
+        }
+
+        [SqliteFunction(Name = "NEWID", Arguments = 0, FuncType = FunctionType.Scalar)]
+        class NewId : SqliteFunction
+        {
+            public override object Invoke(object[] args) => Guid.NewGuid().ToString().ToUpperInvariant();
+        }
+    }
+
+    public class SqlDataReader : IDisposable
+    {
+        readonly SqliteDataReader inner;
+
+        internal SqlDataReader(SqliteDataReader reader) => inner = reader;
+
+        public object this[string name] => inner[name];
+
+        public bool Read() => !inner.IsClosed && inner.Read();
+
+        public void Close() => inner.Close();
+
+        public void Dispose() => Close();
+    }
+}
