@@ -26,11 +26,13 @@ namespace System.Data.SqlClient
             try
             {
                 cn.Open();
-                using (var check = cn.CreateCommand())
-                {
-                    check.CommandText = "PRAGMA journal_mode=WAL; PRAGMA busy_timeout=30000; SELECT COUNT(*) FROM sqlite_master";
-                    check.ExecuteScalar();
-                }
+                // WAL lets 001 update through a second connection while a reader is open.
+                foreach (var sql in new[] { "PRAGMA busy_timeout=30000", "SELECT COUNT(*) FROM sqlite_master", "PRAGMA journal_mode=WAL" })
+                    using (var check = cn.CreateCommand())
+                    {
+                        check.CommandText = sql;
+                        check.ExecuteScalar();
+                    }
             }
             catch (SqliteException ex)
             {

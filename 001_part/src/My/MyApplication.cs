@@ -12,6 +12,8 @@ namespace ファイル情報デフラグ.My
         protected override void OnCreateMainForm()
         {
             MainForm = MyProject.Forms.Form1;
+            // Mono leaves the main form disabled when the login dialog shown in its Load ends with Hide.
+            MainForm.Load += (sender, e) => MainForm.Enabled = true;
         }
     }
 
