@@ -22,17 +22,16 @@ namespace System.Data.SqlClient
             var file = Regex.Match(ConnectionString, @"AttachDbFilename\s*=\s*([^;]*)", RegexOptions.IgnoreCase).Groups[1].Value.Trim();
             if (!IO.File.Exists(file))
                 throw new Exception("An attempt to attach an auto-named database for file " + file + " failed. The file does not exist.");
-            var cn = new SqliteConnection("Data Source=" + file + ";FailIfMissing=True");
+            // WAL lets 001 update through a second connection while a reader is open on the first.
+            var cn = new SqliteConnection("Data Source=" + file + ";FailIfMissing=True;Journal Mode=Wal");
             try
             {
                 cn.Open();
-                // WAL lets 001 update through a second connection while a reader is open.
-                foreach (var sql in new[] { "PRAGMA busy_timeout=30000", "SELECT COUNT(*) FROM sqlite_master", "PRAGMA journal_mode=WAL" })
-                    using (var check = cn.CreateCommand())
-                    {
-                        check.CommandText = sql;
-                        check.ExecuteScalar();
-                    }
+                using (var check = cn.CreateCommand())
+                {
+                    check.CommandText = "SELECT COUNT(*) FROM sqlite_master";
+                    check.ExecuteScalar();
+                }
             }
             catch (SqliteException ex)
             {
@@ -42,9 +41,13 @@ namespace System.Data.SqlClient
             Inner = cn;
         }
 
+        internal readonly List<SqlDataReader> Readers = new List<SqlDataReader>();
+
         public void Close()
         {
             if (Inner == null) return;
+            // SQLite keeps a connection open while a statement of it is left unfinished.
+            foreach (var reader in Readers.ToArray()) reader.Close();
             Inner.Dispose();
             Inner = null;
         }
@@ -86,7 +89,11 @@ namespace System.Data.SqlClient
             return cmd;
         }
 
-        public SqlDataReader ExecuteReader() => new SqlDataReader(Build().ExecuteReader());
+        public SqlDataReader ExecuteReader()
+        {
+            var cmd = Build();
+            return new SqlDataReader(Connection, cmd, cmd.ExecuteReader());
+        }
 
         public int ExecuteNonQuery()
         {
@@ -123,15 +130,28 @@ namespace System.Data.SqlClient
 
     public class SqlDataReader : IDisposable
     {
+        readonly SqlConnection connection;
+        readonly SqliteCommand command;
         readonly SqliteDataReader inner;
 
-        internal SqlDataReader(SqliteDataReader reader) => inner = reader;
+        internal SqlDataReader(SqlConnection connection, SqliteCommand command, SqliteDataReader reader)
+        {
+            this.connection = connection;
+            this.command = command;
+            inner = reader;
+            connection.Readers.Add(this);
+        }
 
         public object this[string name] => inner[name];
 
         public bool Read() => !inner.IsClosed && inner.Read();
 
-        public void Close() => inner.Close();
+        public void Close()
+        {
+            inner.Close();
+            command.Dispose();
+            connection.Readers.Remove(this);
+        }
 
         public void Dispose() => Close();
     }
