@@ -3,6 +3,7 @@
 // (Mono.Data.Sqlite). The file named by AttachDbFilename is opened as a SQLite database.
 using System;
 using System.Collections.Generic;
+using System.Linq;
 using System.Text;
 using System.Text.RegularExpressions;
 using Mono.Data.Sqlite;
@@ -118,7 +119,11 @@ namespace System.Data.SqlClient
                     continue;
                 sb.Append(c);
             }
-            return sb.ToString();
+            // SQL Server lets ORDER BY name a selected table.column by its column name alone;
+            // SQLite does so only for an alias, so each such column gets one.
+            return Regex.Replace(sb.ToString(), @"^(\s*SELECT\s+(?:DISTINCT\s+)?)(.*?)(\sFROM\s)", m => m.Groups[1].Value
+                + string.Join(",", m.Groups[2].Value.Split(',').Select(col => Regex.Replace(col, @"^\s*\w+\.(\w+)\s*$", "$0 AS $1")))
+                + m.Groups[3].Value, RegexOptions.IgnoreCase | RegexOptions.Singleline);
         }
 
         [SqliteFunction(Name = "NEWID", Arguments = 0, FuncType = FunctionType.Scalar)]
