@@ -35,6 +35,9 @@ namespace Tests
             var top = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible && f.Enabled);
             if (steps.Count == 0 || top == null || top == last) return;
             last = top;
+            EventHandler hidden = null;
+            hidden = (s, _) => { if (!top.Visible && last == top) last = null; top.VisibleChanged -= hidden; };
+            top.VisibleChanged += hidden;
             var step = steps.Dequeue();
             timer.Stop();
             top.BeginInvoke((Action)(() =>
@@ -65,6 +68,23 @@ namespace Tests
         };
 
         public Action<Form> Ok => Answer(DialogResult.OK);
+
+        /// <summary>Chooses a path in the main form's file or folder dialog and closes it with OK.</summary>
+        public static Action<Form> Choose(string dialog, string path) => f =>
+        {
+            var main = Application.OpenForms[0];
+            var d = main.GetType().GetProperty(dialog, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(main);
+            Func<string, Control> part = name => (Control)d.GetType().BaseType.GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(d);
+            if (d is FileDialog)
+            {
+                // Typed into the file name box and opened, as a user does.
+                part("fileNameComboBox").Text = path;
+                ((Button)part("openSaveButton")).PerformClick();
+                return;
+            }
+            ((FolderBrowserDialog)d).SelectedPath = path;
+            f.DialogResult = DialogResult.OK;
+        };
 
         /// <summary>Checks the main form, then closes it.</summary>
         public static Action<Form> Check<T>(Action<T> check) where T : Form => f =>

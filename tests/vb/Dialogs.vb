@@ -33,6 +33,12 @@ Public Class Dialogs
         Next
         If top Is Nothing OrElse top Is last Then Return
         last = top
+        Dim hidden As EventHandler = Nothing
+        hidden = Sub()
+                     If Not top.Visible AndAlso last Is top Then last = Nothing
+                     RemoveHandler top.VisibleChanged, hidden
+                 End Sub
+        AddHandler top.VisibleChanged, hidden
         Dim answer = answers.Dequeue()
         Timer1.Stop()
         top.BeginInvoke(Sub()
@@ -68,11 +74,12 @@ Public Class Dialogs
         Return Sub(f) CType(f.Controls(button), Button).PerformClick()
     End Function
 
-    ''' <summary>Chooses a path in a file dialog and closes it with OK.</summary>
+    ''' <summary>Types a path into the file name box of a file dialog and opens it, as a user does.</summary>
     Public Shared Function Choose(dialog As FileDialog, path As String) As Action(Of Form)
         Return Sub(f)
-                   dialog.FileName = path
-                   f.DialogResult = DialogResult.OK
+                   Dim part = Function(name As String) CType(GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Control)
+                   part("fileNameComboBox").Text = path
+                   CType(part("openSaveButton"), Button).PerformClick()
                End Sub
     End Function
 
