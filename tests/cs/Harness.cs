@@ -54,6 +54,8 @@ namespace Tests
             timer.Start();
             var main = program.EntryPoint;
             main.Invoke(null, main.GetParameters().Length == 0 ? null : new object[] { new string[0] });
+            // The hidden login dialog is disposed here rather than by its finalizer at exit.
+            foreach (var hidden in Application.OpenForms.Cast<Form>().ToList()) hidden.Dispose();
             timer.Stop();
             if (failure != null) throw failure;
             Assert.Empty(steps);

@@ -86,6 +86,10 @@ Public Module Env
                                                 End Sub)
         Using d As New Dialogs(steps)
             GetType(T).Assembly.EntryPoint.Invoke(Nothing, {New String() {}})
+            ' The hidden login dialog is disposed here rather than by its finalizer at exit.
+            For Each hidden In Application.OpenForms.Cast(Of Form).ToList()
+                hidden.Dispose()
+            Next
             Assert.Equal(0, d.Left)
         End Using
         If failure IsNot Nothing Then Throw failure
