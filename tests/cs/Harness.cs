@@ -74,8 +74,9 @@ namespace Tests
         /// <summary>Chooses a path in the main form's file or folder dialog and closes it with OK.</summary>
         public static Action<Form> Choose(string dialog, string path) => f =>
         {
-            var main = Application.OpenForms[0];
-            var d = main.GetType().GetProperty(dialog, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(main);
+            const BindingFlags flags = BindingFlags.NonPublic | BindingFlags.Instance;
+            var main = Application.OpenForms.Cast<Form>().First(m => m.GetType().GetProperty(dialog, flags) != null);
+            var d = main.GetType().GetProperty(dialog, flags).GetValue(main);
             Func<string, Control> part = name => (Control)d.GetType().BaseType.GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(d);
             if (d is FileDialog)
             {

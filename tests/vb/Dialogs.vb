@@ -74,10 +74,13 @@ Public Class Dialogs
         Return Sub(f) CType(f.Controls(button), Button).PerformClick()
     End Function
 
-    ''' <summary>Types a path into the file name box of a file dialog and opens it, as a user does.</summary>
-    Public Shared Function Choose(dialog As FileDialog, path As String) As Action(Of Form)
+    ''' <summary>Types a path into the file name box of the main form's file dialog and opens it, as a user does.</summary>
+    Public Shared Function Choose(dialog As String, path As String) As Action(Of Form)
         Return Sub(f)
-                   Dim part = Function(name As String) CType(GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Control)
+                   Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
+                   Dim main = Application.OpenForms.Cast(Of Form).First(Function(m) m.GetType().GetProperty(dialog, flags) IsNot Nothing)
+                   Dim fd = main.GetType().GetProperty(dialog, flags).GetValue(main)
+                   Dim part = Function(name As String) CType(GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fd), Control)
                    part("fileNameComboBox").Text = path
                    CType(part("openSaveButton"), Button).PerformClick()
                End Sub

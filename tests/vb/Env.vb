@@ -87,12 +87,14 @@ Public Module Env
         Using d As New Dialogs(steps)
             GetType(T).Assembly.EntryPoint.Invoke(Nothing, {New String() {}})
             ' The hidden login dialog is disposed here rather than by its finalizer at exit.
-            For Each hidden In Application.OpenForms.Cast(Of Form).ToList()
+            Dim my = GetType(T).Assembly.GetType(GetType(T).Namespace & ".My.MyProject")
+            Dim forms = my.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+            For Each hidden In forms.GetType().GetFields().Select(Function(m) TryCast(m.GetValue(forms), Form)).Where(Function(m) m IsNot Nothing)
                 hidden.Dispose()
             Next
+            If failure IsNot Nothing Then Throw failure
             Assert.Equal(0, d.Left)
         End Using
-        If failure IsNot Nothing Then Throw failure
     End Sub
 
     ''' <summary>A control of a form, found by name.</summary>
