@@ -146,4 +146,74 @@ Public Class Part004Tests
         Assert.Equal(bytes, Body(db, 1, 0))
         Assert.Equal(bytes, Body(db, 1, 1))
     End Sub
+    ''' <summary>Adds one file through the program: choose it, name it, add it.</summary>
+    Private Shared Sub Upload(f As Form1, folder As String, view As String)
+        Node(f, folder)
+        Ctl(Of TabControl)(f, "TabControl1").SelectedIndex = 0
+        Press(f, "Button5")
+        Ctl(Of TextBox)(f, "TextBox1").Text = view
+        Press(f, "Button1")
+    End Sub
+
+    <Fact>
+    Public Sub SelectingUpdatingDownloadingAndDeletingAFile()
+        Folders()
+        Dim local = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".bin")
+        Dim bytes = Enumerable.Range(0, 2500).Select(Function(i) CByte(i * 7 Mod 256)).ToArray()
+        File.WriteAllBytes(local, bytes)
+        Dim saved = local & ".saved"
+        Run(Sub(f)
+                Node(f, "0")
+                Upload(f, "1", "図面")
+                Dim list = Ctl(Of ListView)(f, "ListView1")
+                list.Items(0).Selected = True
+                Assert.Equal("図面", Ctl(Of TextBox)(f, "TextBox1").Text)
+                Assert.Equal(Path.GetFileName(local), Ctl(Of TextBox)(f, "TextBox2").Text)
+                Assert.Equal(2500, f.len)
+                Press(f, "Button4")
+                Ctl(Of TextBox)(f, "TextBox1").Text = "図面（改）"
+                Ctl(Of CheckBox)(f, "CheckBox1").Checked = True
+                Press(f, "Button2")
+                Assert.Equal("図面（改）", list.Items(0).SubItems(2).Text)
+                Assert.Equal("削除", list.Items(0).SubItems(4).Text)
+                list.Items(0).Selected = True
+                Press(f, "Button3")
+                Assert.Empty(list.Items)
+            End Sub, Dialogs.Choose("OpenFileDialog1", local), d.Ok, Dialogs.Choose("SaveFileDialog1", saved), d.Ok, d.Answer(DialogResult.Yes))
+        Assert.Equal(bytes, File.ReadAllBytes(saved))
+        Assert.Equal({"0|-2|図面（改）|1"}, Rows(db, "SELECT * FROM m_file_info", "file_no", "folder_no", "file_view", "del_flag"))
+    End Sub
+
+    <Fact>
+    Public Sub SearchByShownNameRealNameAndDateAloneAndTogether()
+        Folders()
+        AddFile(0, 0, 1, "議事録", "minutes.doc", "2026/12/01 10:00:00")
+        AddFile(1, 0, 2, "営業議事録", "sales.doc", "2026/12/02 10:00:00")
+        AddFile(2, 0, 3, "経理議事録", "account.xls", "2026/11/02 10:00:00")
+        AddFile(3, 0, -2, "削除議事録", "minutes.doc", "2026/12/01 10:00:00")
+        Dim search = Sub(f As Form1, view As String, org As String, day As String)
+                         Ctl(Of TextBox)(f, "TextBox5").Text = view
+                         Ctl(Of TextBox)(f, "TextBox4").Text = org
+                         Ctl(Of MaskedTextBox)(f, "MaskedTextBox1").Text = day
+                         Ctl(Of TabControl)(f, "TabControl1").SelectedIndex = 2
+                         Press(f, "Button9")
+                     End Sub
+        Run(Sub(f)
+                search(f, "議事録", "", "")
+                Assert.Equal({"0.0", "1.0", "2.0"}, Items(f))
+                Assert.Equal("検索結果( 3 件)", Ctl(Of Label)(f, "Label10").Text)
+                search(f, "", ".doc", "")
+                Assert.Equal({"0.0", "1.0"}, Items(f))
+                search(f, "", "", "20261202")
+                Assert.Equal({"1.0"}, Items(f))
+                search(f, "議事録", "doc", "2026/12/01")
+                Assert.Equal({"0.0"}, Items(f))
+                search(f, "なし", "", "")
+                Assert.Equal("検索結果( 0 件)", Ctl(Of Label)(f, "Label10").Text)
+            End Sub)
+        RunProgram(Of Form1)(Sub(f)
+                                 search(f, "議事録", "", "")
+                                 Assert.Equal({"0.0", "1.0"}, Items(f))
+                             End Sub, Dialogs.Login("yamada", "pw1"))
+    End Sub
 End Class
