@@ -32,7 +32,9 @@ namespace Tests
 
         void Tick(object sender, EventArgs e)
         {
-            var top = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible && f.Enabled);
+            if (steps.Count == 0) return;
+            var onMain = OnMainForm.Contains(steps.Peek());
+            var top = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible && f.Enabled && (f.Modal || onMain));
             if (steps.Count == 0 || top == null || top == last) return;
             last = top;
             EventHandler hidden = null;
@@ -89,12 +91,21 @@ namespace Tests
             f.DialogResult = DialogResult.OK;
         };
 
+        static readonly HashSet<Action<Form>> OnMainForm = new HashSet<Action<Form>>();
+
+        /// <summary>A step for the main form rather than for a dialog.</summary>
+        public static Action<Form> OnMain(Action<Form> step)
+        {
+            OnMainForm.Add(step);
+            return step;
+        }
+
         /// <summary>Checks the main form, then closes it.</summary>
-        public static Action<Form> Check<T>(Action<T> check) where T : Form => f =>
+        public static Action<Form> Check<T>(Action<T> check) where T : Form => OnMain(f =>
         {
             try { check((T)f); }
             finally { f.Close(); }
-        };
+        });
 
         public static Action<Form> Login(string name, string password) => f =>
         {
