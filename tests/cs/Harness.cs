@@ -57,7 +57,10 @@ namespace Tests
             var main = program.EntryPoint;
             main.Invoke(null, main.GetParameters().Length == 0 ? null : new object[] { new string[0] });
             // The hidden login dialog is disposed here rather than by its finalizer at exit.
-            foreach (var hidden in Application.OpenForms.Cast<Form>().ToList()) hidden.Dispose();
+            var my = program.GetType(main.DeclaringType.Namespace.Split('.')[0] + ".My.MyProject");
+            var forms = my?.GetProperty("Forms", BindingFlags.NonPublic | BindingFlags.Static).GetValue(null);
+            foreach (var hidden in forms?.GetType().GetFields().Select(m => m.GetValue(forms) as Form).Where(m => m != null) ?? Enumerable.Empty<Form>())
+                hidden.Dispose();
             timer.Stop();
             if (failure != null) throw failure;
             Assert.Empty(steps);
