@@ -35,7 +35,7 @@ namespace Tests
             if (steps.Count == 0) return;
             var onMain = OnMainForm.Contains(steps.Peek());
             var top = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible && f.Enabled && (f.Modal || onMain));
-            if (steps.Count == 0 || top == null || top == last) return;
+            if (top == null || top == last) return;
             last = top;
             EventHandler hidden = null;
             hidden = (s, _) => { if (!top.Visible && last == top) last = null; top.VisibleChanged -= hidden; };
@@ -82,7 +82,7 @@ namespace Tests
             const BindingFlags flags = BindingFlags.NonPublic | BindingFlags.Instance;
             var main = Application.OpenForms.Cast<Form>().First(m => m.GetType().GetProperty(dialog, flags) != null);
             var d = main.GetType().GetProperty(dialog, flags).GetValue(main);
-            Func<string, Control> part = name => (Control)d.GetType().BaseType.GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(d);
+            Func<string, Control> part = name => (Control)d.GetType().BaseType.GetField(name, flags).GetValue(d);
             if (d is FileDialog)
             {
                 // Typed into the file name box and opened, as a user does.

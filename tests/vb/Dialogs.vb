@@ -80,7 +80,7 @@ Public Class Dialogs
                    Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
                    Dim main = Application.OpenForms.Cast(Of Form).First(Function(m) m.GetType().GetProperty(dialog, flags) IsNot Nothing)
                    Dim fd = main.GetType().GetProperty(dialog, flags).GetValue(main)
-                   Dim part = Function(name As String) CType(GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fd), Control)
+                   Dim part = Function(name As String) CType(GetType(FileDialog).GetField(name, flags).GetValue(fd), Control)
                    part("fileNameComboBox").Text = path
                    CType(part("openSaveButton"), Button).PerformClick()
                End Sub

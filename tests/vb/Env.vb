@@ -65,10 +65,15 @@ Public Module Env
         Return CStr(m.GetMethod("EC_password").Invoke(Nothing, {plain, "a1b2c3d4e5f6g7"}))
     End Function
 
+    ''' <summary>The My.Forms of the program that holds T: its forms' default instances.</summary>
+    Private Function MyForms(Of T As Form)() As Object
+        Dim my = GetType(T).Assembly.GetType(GetType(T).Namespace & ".My.MyProject")
+        Return my.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+    End Function
+
     ''' <summary>The default instance of a program's Form1, which its start shows.</summary>
     Public Function MainForm(Of T As Form)() As T
-        Dim my = GetType(T).Assembly.GetType(GetType(T).Namespace & ".My.MyProject")
-        Dim forms = my.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim forms = MyForms(Of T)()
         Return CType(forms.GetType().GetProperty("Form1").GetValue(forms), T)
     End Function
 
@@ -87,14 +92,18 @@ Public Module Env
         Using d As New Dialogs(steps)
             GetType(T).Assembly.EntryPoint.Invoke(Nothing, {New String() {}})
             ' The hidden login dialog is disposed here rather than by its finalizer at exit.
-            Dim my = GetType(T).Assembly.GetType(GetType(T).Namespace & ".My.MyProject")
-            Dim forms = my.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+            Dim forms = MyForms(Of T)()
             For Each hidden In forms.GetType().GetFields().Select(Function(m) TryCast(m.GetValue(forms), Form)).Where(Function(m) m IsNot Nothing)
                 hidden.Dispose()
             Next
             If failure IsNot Nothing Then Throw failure
             Assert.Equal(0, d.Left)
         End Using
+    End Sub
+
+    ''' <summary>Runs a program's entry point after logging in as the administrator admin.</summary>
+    Public Sub RunAsAdministrator(Of T As Form)(check As Action(Of T), ParamArray steps() As Action(Of Form))
+        RunProgram(check, {Dialogs.Login("admin", "kanri")}.Concat(steps).ToArray())
     End Sub
 
     ''' <summary>A control of a form, found by name.</summary>

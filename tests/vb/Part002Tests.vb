@@ -4,10 +4,6 @@ Public Class Part002Tests
     Private ReadOnly db As String = NewDatabase()
     Private ReadOnly d As New Dialogs()
 
-    Private Sub Run(check As Action(Of Form1), ParamArray steps() As Action(Of Form))
-        RunProgram(Of Form1)(check, {Dialogs.Login("admin", "kanri")}.Concat(steps).ToArray())
-    End Sub
-
     Private Shared Sub Fill(f As Form1, no As String, name As String, login As String, password As String)
         Ctl(Of TextBox)(f, "TextBox3").Text = no
         Ctl(Of TextBox)(f, "TextBox4").Text = name
@@ -17,7 +13,7 @@ Public Class Part002Tests
 
     <Fact>
     Public Sub StartShowsTheUserListAfterAdministratorLogin()
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Dim list = Ctl(Of ListView)(f, "ListView1")
                 Assert.Equal("ZZZZZZZZZZ", list.Items(0).Text)
                 Assert.Equal("管理者", list.Items(0).SubItems(1).Text)
@@ -40,7 +36,7 @@ Public Class Part002Tests
     <Fact>
     Public Sub SelectingAUserFillsItsFieldsAndNewClearsThem()
         Exec(db, "INSERT INTO m_user VALUES ('U001', '山田', 'メモ', 'yamada', @p, 1)", Encrypt("pw1"))
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Dim list = Ctl(Of ListView)(f, "ListView1")
                 list.Items(0).Selected = True
                 Assert.Equal("yamada", Ctl(Of TextBox)(f, "TextBox6").Text)
@@ -62,7 +58,7 @@ Public Class Part002Tests
     <Fact>
     Public Sub RegisteringANewUserChecksItsFieldsAndStoresTheEncryptedPassword()
         Exec(db, "INSERT INTO m_user VALUES ('U001', '山田', '', 'yamada', @p, 0)", Encrypt("pw1"))
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Dim register = Ctl(Of Button)(f, "Button1")
                 For Each bad In {({"", "n", "l", "p"}), ({"ZZZZZZZZZZ", "n", "l", "p"}), ({"U002", "", "l", "p"}),
                                  ({"U002", "n", "", "p"}), ({"U002", "n", "l", ""}), ({"U002", "n", "yamada", "p"})}
@@ -85,7 +81,7 @@ Public Class Part002Tests
     <Fact>
     Public Sub UpdatingAUserAfterYesRewritesItsRow()
         Exec(db, "INSERT INTO m_user VALUES ('U001', '山田', '', 'yamada', @p, 0)", Encrypt("pw1"))
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Ctl(Of ListView)(f, "ListView1").Items(0).Selected = True
                 Ctl(Of TextBox)(f, "TextBox4").Text = "山田太郎"
                 Ctl(Of TextBox)(f, "TextBox7").Text = "pw9"
@@ -103,7 +99,7 @@ Public Class Part002Tests
     Public Sub DeletingAUserAfterYesRemovesItsGroupMemberships()
         Exec(db, "INSERT INTO m_user VALUES ('U001', '山田', '', 'yamada', @p, 0)", Encrypt("pw1"))
         Exec(db, "INSERT INTO tbl_group VALUES ('A01', 'U001')")
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Dim list = Ctl(Of ListView)(f, "ListView1")
                 list.Items(0).Selected = True
                 Ctl(Of Button)(f, "Button2").PerformClick()

@@ -21,10 +21,6 @@ Public Class Part003Tests
         ftp.UploadData(FtpUrl & save, Text.Encoding.UTF8.GetBytes(view & ver))
     End Sub
 
-    Private Sub Run(check As Action(Of Form1), ParamArray steps() As Action(Of Form))
-        RunProgram(Of Form1)(check, {Dialogs.Login("admin", "kanri")}.Concat(steps).ToArray())
-    End Sub
-
     Private Shared Function Items(f As Form1) As String()
         Return Ctl(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "." & i.SubItems(1).Text).ToArray()
     End Function
@@ -40,7 +36,7 @@ Public Class Part003Tests
 
     <Fact>
     Public Sub StartListsTheTrashNewestVersionFirst()
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Assert.Equal({"5.1", "5.0"}, Items(f))
                 Dim list = Ctl(Of ListView)(f, "ListView1")
                 Assert.Equal("1,234,567", list.Items(1).SubItems(6).Text)
@@ -63,7 +59,7 @@ Public Class Part003Tests
 
     <Fact>
     Public Sub TheCheckBoxSwitchesToFilesFlaggedDeletedAndBack()
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Dim check = Ctl(Of CheckBox)(f, "CheckBox1")
                 check.Checked = True
                 Assert.Equal({"6.0"}, Items(f))
@@ -76,7 +72,7 @@ Public Class Part003Tests
     <Fact>
     Public Sub DownloadWritesTheBodyFromTheServer()
         Dim saved = Path.Combine(Path.GetTempPath(), id & ".doc")
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Ctl(Of ListView)(f, "ListView1").Items(1).Selected = True
                 Assert.True(Ctl(Of Button)(f, "Button3").Enabled)
                 Ctl(Of Button)(f, "Button4").PerformClick()
@@ -86,7 +82,7 @@ Public Class Part003Tests
 
     <Fact>
     Public Sub DeleteAfterYesRemovesTheSelectedRowsAndBodiesAndNoDeletesNothing()
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Dim list = Ctl(Of ListView)(f, "ListView1")
                 list.Items(0).Selected = True
                 list.Items(1).Selected = True

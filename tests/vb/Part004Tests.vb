@@ -22,10 +22,6 @@ Public Class Part004Tests
         Exec(db, "INSERT INTO m_file_info VALUES (@p, @p1, @p2, @p3, @p4, @p5, 0, @p6, 1234567)", no, ver, folder, view, "save-" & no & "-" & ver, org, sakusei)
     End Sub
 
-    Private Sub Run(check As Action(Of Form1), ParamArray steps() As Action(Of Form))
-        RunProgram(Of Form1)(check, {Dialogs.Login("admin", "kanri")}.Concat(steps).ToArray())
-    End Sub
-
     Private Shared Function Node(f As Form1, key As String) As TreeNode
         Dim tree = Ctl(Of TreeView)(f, "TreeView1")
         tree.SelectedNode = tree.Nodes.Find(key, True)(0)
@@ -52,7 +48,7 @@ Public Class Part004Tests
 
     <Fact>
     Public Sub StartAsAdministratorCreatesTheRootAndListsEveryGroup()
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Assert.Equal("ファイル管理（管理者）", f.Text)
                 Assert.Equal({"ROOT"}, Names(Ctl(Of TreeView)(f, "TreeView1").Nodes))
                 Assert.Equal({"全ユーザ", "管理者", "営業", "経理"}, Ctl(Of ComboBox)(f, "ComboBox1").Items.Cast(Of Object).Select(Function(i) i.ToString()))
@@ -80,7 +76,7 @@ Public Class Part004Tests
         AddFile(0, 0, 2, "見積", "a.txt", "2026/12/01 10:00:00")
         AddFile(0, 1, 2, "見積", "a.txt", "2026/12/02 10:00:00")
         AddFile(1, 0, 2, "請求", "b.txt", "2026/12/03 10:00:00")
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Assert.Equal({"共有", "営業部", "経理部", "削除済み"}, Names(Node(f, "0").Nodes))
                 Node(f, "2")
                 Assert.Equal("営業部", Ctl(Of TextBox)(f, "TextBox3").Text)
@@ -98,7 +94,7 @@ Public Class Part004Tests
     Public Sub AddingChangingAndDeletingAFolder()
         Folders()
         AddFile(0, 0, 3, "予算", "c.txt", "2026/12/01 10:00:00")
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Node(f, "0")
                 Press(f, "Button8")
                 Assert.Equal("新しいファルダ", Node(f, "5").Text)
@@ -123,7 +119,7 @@ Public Class Part004Tests
         Dim local = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
         Dim bytes = Enumerable.Range(0, 3000).Select(Function(i) CByte(i Mod 251)).ToArray()
         File.WriteAllBytes(local, bytes)
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Node(f, "0")
                 Node(f, "2")
                 Ctl(Of TabControl)(f, "TabControl1").SelectedIndex = 0
@@ -162,7 +158,7 @@ Public Class Part004Tests
         Dim bytes = Enumerable.Range(0, 2500).Select(Function(i) CByte(i * 7 Mod 256)).ToArray()
         File.WriteAllBytes(local, bytes)
         Dim saved = local & ".saved"
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Node(f, "0")
                 Upload(f, "1", "図面")
                 Dim list = Ctl(Of ListView)(f, "ListView1")
@@ -198,7 +194,7 @@ Public Class Part004Tests
                          Ctl(Of TabControl)(f, "TabControl1").SelectedIndex = 2
                          Press(f, "Button9")
                      End Sub
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 search(f, "議事録", "", "")
                 Assert.Equal({"0.0", "1.0", "2.0"}, Items(f))
                 Assert.Equal("検索結果( 3 件)", Ctl(Of Label)(f, "Label10").Text)

@@ -11,10 +11,6 @@ Public Class Part005Tests
         Exec(db, "INSERT INTO tbl_group VALUES ('A01', 'U001')")
     End Sub
 
-    Private Sub Run(check As Action(Of Form1), ParamArray steps() As Action(Of Form))
-        RunProgram(Of Form1)(check, {Dialogs.Login("admin", "kanri")}.Concat(steps).ToArray())
-    End Sub
-
     Private Shared Function Texts(list As ListView) As String()
         Return list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
     End Function
@@ -26,7 +22,7 @@ Public Class Part005Tests
 
     <Fact>
     Public Sub StartShowsTheGroupsAndAllUsers()
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Assert.Equal({"管理者", "営業"}, Ctl(Of ComboBox)(f, "ComboBox1").Items.Cast(Of Object).Select(Function(i) i.ToString()))
                 Assert.Equal({"U001", "U002", "ZZZZZZZZZZ"}, Texts(Ctl(Of ListView)(f, "ListView2")).OrderBy(Function(s) s))
             End Sub)
@@ -43,7 +39,7 @@ Public Class Part005Tests
 
     <Fact>
     Public Sub SelectingAGroupListsItsMembers()
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 SelectGroup(f, "営業")
                 Assert.Equal({"U001"}, Texts(Ctl(Of ListView)(f, "ListView1")))
                 SelectGroup(f, "管理者")
@@ -53,7 +49,7 @@ Public Class Part005Tests
 
     <Fact>
     Public Sub AddingAUserTwiceListsItOnce()
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 SelectGroup(f, "営業")
                 Dim all = Ctl(Of ListView)(f, "ListView2")
                 Dim suzuki = all.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "U002")
@@ -68,7 +64,7 @@ Public Class Part005Tests
 
     <Fact>
     Public Sub RemovingAMemberButNotTheAdministratorFromZZZ()
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 Dim members = Ctl(Of ListView)(f, "ListView1")
                 SelectGroup(f, "管理者")
                 members.Items(0).Selected = True
@@ -83,7 +79,7 @@ Public Class Part005Tests
 
     <Fact>
     Public Sub RegisteringRewritesTheGroupsMembersForTheNextStart()
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 SelectGroup(f, "営業")
                 Ctl(Of ListView)(f, "ListView1").Items(0).Selected = True
                 Ctl(Of Button)(f, "Button2").PerformClick()
@@ -93,7 +89,7 @@ Public Class Part005Tests
             End Sub, d.Ok)
         Assert.Equal({"登録しました。"}, d.Texts)
         Assert.Equal({"U002"}, Rows(db, "SELECT * FROM tbl_group WHERE group_no = 'A01'", "user_no"))
-        Run(Sub(f)
+        RunAsAdministrator(Of Form1)(Sub(f)
                 SelectGroup(f, "営業")
                 Assert.Equal({"U002"}, Texts(Ctl(Of ListView)(f, "ListView1")))
             End Sub)
