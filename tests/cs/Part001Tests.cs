@@ -14,7 +14,7 @@ namespace Tests
 
         public Part001Tests()
         {
-            Registry.CurrentUser.CreateSubKey(Key + "：FTP").SetValue("SQL_FILE", db);
+            using (var k = Registry.CurrentUser.CreateSubKey(Key + "：FTP")) k.SetValue("SQL_FILE", db);
             Exec(db, "INSERT INTO m_user VALUES ('U001', '山田', '', 'yamada', @p, 0)", Encrypt("pw1"));
         }
 

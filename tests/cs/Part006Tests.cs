@@ -23,9 +23,11 @@ namespace Tests
         [Fact]
         public void StartShowsTheRegisteredDatabaseAndFolder()
         {
-            var k = Registry.CurrentUser.CreateSubKey(Key);
-            k.SetValue("SQL_FILE", db);
-            k.SetValue("FOLDER", "/tmp");
+            using (var k = Registry.CurrentUser.CreateSubKey(Key))
+            {
+                k.SetValue("SQL_FILE", db);
+                k.SetValue("FOLDER", "/tmp");
+            }
             new Harness(Check<Form1>(f =>
             {
                 Assert.Equal(db, Ctl<TextBox>(f, "TextBox1").Text);
@@ -63,7 +65,7 @@ namespace Tests
         [Fact]
         public void ConnectionTestEnablesRegistrationOnlyForADatabaseFile()
         {
-            Registry.CurrentUser.CreateSubKey(Key).SetValue("SQL_FILE", db);
+            using (var k = Registry.CurrentUser.CreateSubKey(Key)) k.SetValue("SQL_FILE", db);
             var notDatabase = Path.GetTempFileName();
             File.WriteAllText(notDatabase, "これはデータベースではありません。これはデータベースではありません。これはデータベースではありません。");
             var h = new Harness();

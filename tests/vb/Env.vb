@@ -21,12 +21,17 @@ Public Module Env
         Exec(db, "INSERT INTO m_user VALUES ('ZZZZZZZZZZ', '管理者', '管理者', 'admin', @p, 0)", Encrypt("kanri"))
         Exec(db, "INSERT INTO m_group VALUES ('ZZZ', '管理者')")
         Exec(db, "INSERT INTO tbl_group VALUES ('ZZZ', 'ZZZZZZZZZZ')")
-        Registry.CurrentUser.CreateSubKey(Key).SetValue("SQL_FILE", db)
-        Dim k = Registry.CurrentUser.CreateSubKey(FtpKey)
-        k.SetValue("SQL_FILE", db)
-        k.SetValue("FTP_URL", FtpUrl)
-        k.SetValue("FTP_USER", "anonymous")
-        k.SetValue("FTP_PASSWORD", Encrypt("ftp"))
+        ' Keys are closed (and so saved) here: Mono saves a key left open on a timer, and one that
+        ' fires while the process ends races the finalizer's save of the same file and ends the run.
+        Using k = Registry.CurrentUser.CreateSubKey(Key)
+            k.SetValue("SQL_FILE", db)
+        End Using
+        Using k = Registry.CurrentUser.CreateSubKey(FtpKey)
+            k.SetValue("SQL_FILE", db)
+            k.SetValue("FTP_URL", FtpUrl)
+            k.SetValue("FTP_USER", "anonymous")
+            k.SetValue("FTP_PASSWORD", Encrypt("ftp"))
+        End Using
         Return db
     End Function
 
