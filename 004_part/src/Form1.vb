@@ -383,6 +383,9 @@ Public Class Form1
 
         '   アイテムを選択していない場合
         If ListView1.SelectedItems.Count = 0 Then
+            Button2.Enabled = False
+            Button3.Enabled = False
+            Button4.Enabled = False
             Exit Sub
         End If
 
@@ -421,21 +424,25 @@ Public Class Form1
         DR.Close()
 
         ' ボタン属性
-        Button1.Enabled = True
+        Button1.Enabled = False
         Button2.Enabled = True
         Button3.Enabled = True
         Button4.Enabled = True
         '   アイテムのサイズチェック
 
-        Dim FTP_Req As System.Net.FtpWebRequest = CType(System.Net.WebRequest.Create(New Uri(FTP_URL & SV_file_save)), System.Net.FtpWebRequest)
-        FTP_Req.Credentials = New System.Net.NetworkCredential(FTP_USER, FTP_PASSWORD)
+        Try
+            Dim FTP_Req As System.Net.FtpWebRequest = CType(System.Net.WebRequest.Create(New Uri(FTP_URL & SV_file_save)), System.Net.FtpWebRequest)
+            FTP_Req.Credentials = New System.Net.NetworkCredential(FTP_USER, FTP_PASSWORD)
 
-        '   ファイルの詳細な情報を取得するためSIZEメソッドを使う
-        FTP_Req.Method = System.Net.WebRequestMethods.Ftp.GetFileSize
+            '   ファイルの詳細な情報を取得するためSIZEメソッドを使う
+            FTP_Req.Method = System.Net.WebRequestMethods.Ftp.GetFileSize
 
-        Dim ftpRes As System.Net.FtpWebResponse = CType(FTP_Req.GetResponse(), System.Net.FtpWebResponse)
-        len = ftpRes.ContentLength
-        ftpRes.Close()
+            Dim ftpRes As System.Net.FtpWebResponse = CType(FTP_Req.GetResponse(), System.Net.FtpWebResponse)
+            len = ftpRes.ContentLength
+            ftpRes.Close()
+        Catch ex As Exception
+            MessageBox.Show("次のエラーが発生したため出力できません。" & vbCrLf & ex.Message, "ファイル管理")
+        End Try
 
         TabControl1.SelectedIndex = 0                       ' ファイルタブ選択
     End Sub
@@ -460,6 +467,7 @@ Public Class Form1
         ' 管理者でない場合追加選択条件
         If RetKanri = "0" Then
             SCOM = SCOM & " AND m_folder_info.group_no = '000' "
+            SCOM = SCOM & " AND m_file_info.del_flag = 0 "
         End If
 
         ' 検索条件
@@ -488,6 +496,7 @@ Public Class Form1
             SCOM = SCOM & " OR  m_file_info.folder_no != -2 "
             SCOM = SCOM & " AND m_folder_info.group_no != '000' "
             SCOM = SCOM & " AND tbl_group.user_no = @user_no "
+            SCOM = SCOM & " AND m_file_info.del_flag = 0 "
             SK1.Parameters.AddWithValue("@user_no", If(StrNo, String.Empty))
 
             ' 検索条件
@@ -514,6 +523,10 @@ Public Class Form1
 
             ' アイテムクリア
             ListView1.Items.Clear()
+            ' ボタン属性（選択中のアイテムがなくなるため）
+            Button2.Enabled = False
+            Button3.Enabled = False
+            Button4.Enabled = False
             Label10.Text = "検索結果( 0 件)"
             Do While DR.Read()
                 ' ファイルNO
@@ -1017,30 +1030,42 @@ Public Class Form1
         ' アップロード開始
         Dim flSize As Long = 0                      ' アップロード済みファイルサイズ
         ProgressBar1.Value = 0
-        Dim stream As IO.Stream = FTP_Req.GetRequestStream
-        Dim srcStream As New IO.FileStream(FTP_FileName, IO.FileMode.Open, IO.FileAccess.Read)
-        ' Data is copied in 1 KB blocks so the progress bar updates as it goes.
-        Dim buffer(1023) As Byte
-        Do
-            Dim readSize As Integer = srcStream.Read(buffer, 0, buffer.Length)
-            If readSize = 0 Then
-                Exit Do
-            End If
-            stream.Write(buffer, 0, readSize)
-            ' サイズを読み込む
-            flSize += readSize
-            ' len was set just above to the local file size. For example, 300 of 1200 bytes sets
-            ' the bar to 25.
-            ProgressBar1.Value = CInt(flSize / len * 100)
-        Loop
-        srcStream.Close()
-        stream.Close()
-        ProgressBar1.Value = 0
+        Try
+            Dim stream As IO.Stream = FTP_Req.GetRequestStream
+            Using srcStream As New IO.FileStream(FTP_FileName, IO.FileMode.Open, IO.FileAccess.Read)
+                ' Data is copied in 1 KB blocks so the progress bar updates as it goes.
+                Dim buffer(1023) As Byte
+                Do
+                    Dim readSize As Integer = srcStream.Read(buffer, 0, buffer.Length)
+                    If readSize = 0 Then
+                        Exit Do
+                    End If
+                    stream.Write(buffer, 0, readSize)
+                    ' サイズを読み込む
+                    flSize += readSize
+                    ' len was set just above to the local file size. For example, 300 of 1200 bytes sets
+                    ' the bar to 25.
+                    ProgressBar1.Value = CInt(flSize / len * 100)
+                Loop
+            End Using
+            stream.Close()
+            ProgressBar1.Value = 0
 
-        ' The upload is only completed, and the server's reply received, after the request stream
-        ' is closed. That is why GetResponse comes after stream.Close.
-        Dim FTPRes As System.Net.FtpWebResponse = CType(FTP_Req.GetResponse(), System.Net.FtpWebResponse)
-        FTPRes.Close()
+            ' The upload is only completed, and the server's reply received, after the request stream
+            ' is closed. That is why GetResponse comes after stream.Close.
+            Dim FTPRes As System.Net.FtpWebResponse = CType(FTP_Req.GetResponse(), System.Net.FtpWebResponse)
+            FTPRes.Close()
+        Catch ex As Exception
+            ProgressBar1.Value = 0
+            MessageBox.Show("次のエラーが発生したため登録できません。" & vbCrLf & ex.Message, "ファイル管理")
+            '   登録したファイル情報を取り消す（実体のない行を残さない）
+            SK.CommandText = "DELETE FROM m_file_info WHERE file_no = @file_no AND file_ver = @file_ver"
+            SK.Parameters.AddWithValue("@file_no", Fl_NO)
+            SK.Parameters.AddWithValue("@file_ver", Fl_Ver)
+            SK.ExecuteNonQuery()
+            SK.Dispose()
+            Exit Sub
+        End Try
 
         '   再表示
         Dim SK1 As SqlCommand
@@ -1147,30 +1172,30 @@ Public Class Form1
                 Dim FTPRes As System.Net.FtpWebResponse = CType(FTP_Req.GetResponse(), System.Net.FtpWebResponse)
                 Dim strm As System.IO.Stream = FTPRes.GetResponseStream()
                 ' FileMode.Create overwrites an existing file at the chosen path.
-                Dim stream As New IO.FileStream(in_name, IO.FileMode.Create, IO.FileAccess.Write)
-                Dim buffer(1023) As Byte
+                Using stream As New IO.FileStream(in_name, IO.FileMode.Create, IO.FileAccess.Write)
+                    Dim buffer(1023) As Byte
 
-                ' ダウンロード開始
+                    ' ダウンロード開始
 
-                Dim flSize As Long = 0                      ' ダウンロード済みファイルサイズ
-                ProgressBar1.Value = 0
+                    Dim flSize As Long = 0                      ' ダウンロード済みファイルサイズ
+                    ProgressBar1.Value = 0
 
 
-                Do
-                    Dim readSize As Integer = strm.Read(buffer, 0, buffer.Length)
-                    If readSize = 0 Then
-                        Exit Do
-                    End If
-                    stream.Write(buffer, 0, readSize)
-                    ' サイズを読み込む
-                    flSize += readSize
-                    ' len holds the FTP size fetched when the list row was selected, so a row must
-                    ' be selected first. For example, 512 bytes of a 2048-byte file sets the bar
-                    ' to 25.
-                    ProgressBar1.Value = CInt(flSize / len * 100)
-                Loop
+                    Do
+                        Dim readSize As Integer = strm.Read(buffer, 0, buffer.Length)
+                        If readSize = 0 Then
+                            Exit Do
+                        End If
+                        stream.Write(buffer, 0, readSize)
+                        ' サイズを読み込む
+                        flSize += readSize
+                        ' len holds the FTP size fetched when the list row was selected, so a row must
+                        ' be selected first. For example, 512 bytes of a 2048-byte file sets the bar
+                        ' to 25.
+                        ProgressBar1.Value = CInt(flSize / len * 100)
+                    Loop
 
-                stream.Close()
+                End Using
                 strm.Close()
                 ProgressBar1.Value = 0
 

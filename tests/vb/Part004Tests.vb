@@ -86,7 +86,11 @@ Public Class Part004Tests
                 Dim list = Ctl(Of ListView)(f, "ListView1")
                 Assert.Equal({Color.Black, Color.Red, Color.Black}, list.Items.Cast(Of ListViewItem).Select(Function(i) If(i.ForeColor = Color.Red, Color.Red, Color.Black)))
                 Assert.Equal("1,234,567", list.Items(0).SubItems(6).Text)
-            End Sub)
+                ' A row whose body is not on the server is still shown, with the server's error.
+                list.Items(2).Selected = True
+                Assert.Equal("請求", Ctl(Of TextBox)(f, "TextBox1").Text)
+            End Sub, d.Ok)
+        Assert.StartsWith("次のエラーが発生したため", d.Texts.Single())
         RunProgram(Of Form1)(Sub(f) Assert.Equal({"共有", "営業部"}, Names(Node(f, "0").Nodes)), Dialogs.Login("yamada", "pw1"))
     End Sub
 
@@ -141,6 +145,17 @@ Public Class Part004Tests
         Assert.StartsWith(Date.Now.ToString("yyyy/MM/dd"), stored(0).Split("|"c)(6))
         Assert.Equal(bytes, Body(db, 1, 0))
         Assert.Equal(bytes, Body(db, 1, 1))
+        ' An upload the server refuses is reported and leaves no row behind.
+        Using k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(FtpKey)
+            k.SetValue("FTP_URL", FtpUrl & "missing/")
+        End Using
+        RunAsAdministrator(Of Form1)(Sub(f)
+                Node(f, "0")
+                Upload(f, "2", "拒否")
+                Assert.Equal({"1.1", "1.0"}, Items(f))
+            End Sub, Dialogs.Choose("OpenFileDialog1", local), d.Ok)
+        Assert.StartsWith("次のエラーが発生したため登録できません。", d.Texts(3))
+        Assert.Equal(2, Rows(db, "SELECT * FROM m_file_info WHERE file_no = 1", "file_ver").Count)
     End Sub
     ''' <summary>Adds one file through the program: choose it, name it, add it.</summary>
     Private Shared Sub Upload(f As Form1, folder As String, view As String)
@@ -166,7 +181,17 @@ Public Class Part004Tests
                 Assert.Equal("図面", Ctl(Of TextBox)(f, "TextBox1").Text)
                 Assert.Equal(Path.GetFileName(local), Ctl(Of TextBox)(f, "TextBox2").Text)
                 Assert.Equal(2500, f.len)
+                ' Adding needs a file chosen with Button5, not a selected row.
+                Assert.False(Ctl(Of Button)(f, "Button1").Enabled)
                 Press(f, "Button4")
+                ' Without a selected row (unselected, or a new search) the row's buttons are off.
+                list.Items(0).Selected = False
+                Assert.False(Ctl(Of Button)(f, "Button4").Enabled)
+                list.Items(0).Selected = True
+                Ctl(Of TabControl)(f, "TabControl1").SelectedIndex = 2
+                Press(f, "Button9")
+                Assert.False(Ctl(Of Button)(f, "Button2").Enabled)
+                list.Items(0).Selected = True
                 Ctl(Of TextBox)(f, "TextBox1").Text = "図面（改）"
                 Ctl(Of CheckBox)(f, "CheckBox1").Checked = True
                 Press(f, "Button2")
@@ -187,6 +212,9 @@ Public Class Part004Tests
         AddFile(1, 0, 2, "営業議事録", "sales.doc", "2026/12/02 10:00:00")
         AddFile(2, 0, 3, "経理議事録", "account.xls", "2026/11/02 10:00:00")
         AddFile(3, 0, -2, "削除議事録", "minutes.doc", "2026/12/01 10:00:00")
+        AddFile(4, 0, 1, "旧議事録", "old.doc", "2026/12/03 10:00:00")
+        AddFile(5, 0, 2, "旧営業議事録", "old.doc", "2026/12/03 10:00:00")
+        Exec(db, "UPDATE m_file_info SET del_flag = 1 WHERE file_no IN (4, 5)")
         Dim search = Sub(f As Form1, view As String, org As String, day As String)
                          Ctl(Of TextBox)(f, "TextBox5").Text = view
                          Ctl(Of TextBox)(f, "TextBox4").Text = org
@@ -196,10 +224,10 @@ Public Class Part004Tests
                      End Sub
         RunAsAdministrator(Of Form1)(Sub(f)
                 search(f, "議事録", "", "")
-                Assert.Equal({"0.0", "1.0", "2.0"}, Items(f))
-                Assert.Equal("検索結果( 3 件)", Ctl(Of Label)(f, "Label10").Text)
+                Assert.Equal({"0.0", "1.0", "2.0", "4.0", "5.0"}, Items(f))
+                Assert.Equal("検索結果( 5 件)", Ctl(Of Label)(f, "Label10").Text)
                 search(f, "", ".doc", "")
-                Assert.Equal({"0.0", "1.0"}, Items(f))
+                Assert.Equal({"0.0", "1.0", "4.0", "5.0"}, Items(f))
                 search(f, "", "", "20261202")
                 Assert.Equal({"1.0"}, Items(f))
                 search(f, "議事録", "doc", "2026/12/01")
@@ -207,6 +235,7 @@ Public Class Part004Tests
                 search(f, "なし", "", "")
                 Assert.Equal("検索結果( 0 件)", Ctl(Of Label)(f, "Label10").Text)
             End Sub)
+        ' A user outside ZZZ does not find files flagged deleted, as in the folder view.
         RunProgram(Of Form1)(Sub(f)
                                  search(f, "議事録", "", "")
                                  Assert.Equal({"0.0", "1.0"}, Items(f))
