@@ -48,6 +48,7 @@ Public Class Form1
             If Not ReturnDialog Then
                 Button3.Enabled = False
                 Button4.Enabled = False
+                CheckBox1.Enabled = False
                 Return
             End If
 
@@ -184,21 +185,21 @@ Public Class Form1
                 ' 受信したデータ
                 Dim resStrem As Stream = ftpRes.GetResponseStream()
                 'ダウンロードファイルの書き込み先ストリーム(FileStream)を用意する
-                Dim fileStrem As New FileStream(S2File, FileMode.Create, FileAccess.Write)
+                Using fileStrem As New FileStream(S2File, FileMode.Create, FileAccess.Write)
 
-                'データをダウンロードする
-                Dim readSize As Integer
-                ' A 2,500-byte file is written in three chunks: 1024, 1024 and 452 bytes.
-                Dim rBuff(1023) As Byte '1024バイトバッファー
-                Do
-                    'resStremからデータを最大数rBuffに読込む
-                    readSize = resStrem.Read(rBuff, 0, rBuff.Length)
-                    '0の場合読込み完了
-                    If readSize = 0 Then Exit Do
-                    'ファイルに書き込む
-                    fileStrem.Write(rBuff, 0, readSize)
-                Loop
-                fileStrem.Close()
+                    'データをダウンロードする
+                    Dim readSize As Integer
+                    ' A 2,500-byte file is written in three chunks: 1024, 1024 and 452 bytes.
+                    Dim rBuff(1023) As Byte '1024バイトバッファー
+                    Do
+                        'resStremからデータを最大数rBuffに読込む
+                        readSize = resStrem.Read(rBuff, 0, rBuff.Length)
+                        '0の場合読込み完了
+                        If readSize = 0 Then Exit Do
+                        'ファイルに書き込む
+                        fileStrem.Write(rBuff, 0, readSize)
+                    Loop
+                End Using
                 resStrem.Close()
                 ftpRes.Close()
                 MessageBox.Show("ファイルがダウンロードされました。" & vbCrLf &
@@ -263,21 +264,29 @@ Public Class Form1
             Catch ex As Exception
                 MessageBox.Show("次のエラーが発生したため削除できません。" & vbCrLf &
                                     ex.Message, "削除")
+                ' レコードが残るためFTPファイルも残す
+                Cmd.Dispose()
+                Continue For
             End Try
             Cmd.Dispose()
             '********************************************
             ' FTPファイル削除
             '********************************************
-            Dim uri As New Uri(FTP_URL & SV_file_save)
-            Dim req As FtpWebRequest = CType(WebRequest.Create(uri), FtpWebRequest)
-            'ユーザー名とパスワードを指定
-            req.Credentials = New NetworkCredential(FTP_USER, FTP_PASSWORD)
+            Try
+                Dim uri As New Uri(FTP_URL & SV_file_save)
+                Dim req As FtpWebRequest = CType(WebRequest.Create(uri), FtpWebRequest)
+                'ユーザー名とパスワードを指定
+                req.Credentials = New NetworkCredential(FTP_USER, FTP_PASSWORD)
 
-            'MethodにDELEを指定
-            req.Method = "DELE"
+                'MethodにDELEを指定
+                req.Method = "DELE"
 
-            Dim res As FtpWebResponse = CType(req.GetResponse(), FtpWebResponse)
-            res.Close()
+                Dim res As FtpWebResponse = CType(req.GetResponse(), FtpWebResponse)
+                res.Close()
+            Catch ex As Exception
+                MessageBox.Show("次のエラーが発生したため削除できません。" & vbCrLf &
+                                    ex.Message, "削除")
+            End Try
 
         Next cnt
 

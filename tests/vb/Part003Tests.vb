@@ -51,6 +51,7 @@ Public Class Part003Tests
         Dim off As Action(Of Form1) = Sub(f)
                                           Assert.Empty(Items(f))
                                           Assert.False(Ctl(Of Button)(f, "Button4").Enabled)
+                                          Assert.False(Ctl(Of CheckBox)(f, "CheckBox1").Enabled)
                                       End Sub
         RunProgram(off, Dialogs.Login("yamada", "pw1"), d.Ok, Dialogs.Login("admin", "x"), d.Ok, Dialogs.Login("admin", "y"), d.Ok)
         Assert.Equal(3, d.Texts.Count)
@@ -96,5 +97,21 @@ Public Class Part003Tests
         Assert.False(OnServer(5, 0))
         Assert.False(OnServer(5, 1))
         Assert.True(OnServer(6, 0))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteKeepsTheBodyOfARowTheDatabaseRefusesAndGoesOnPastABodyMissingOnTheServer()
+        Exec(db, "INSERT INTO m_file_info VALUES (7, 0, -2, '消失', @p, 'gone.doc', 0, '2026/12/15 09:00:00', 5)", id & "-7-0")
+        Exec(db, "CREATE TRIGGER keep BEFORE DELETE ON m_file_info WHEN old.file_no = 5 AND old.file_ver = 1 BEGIN SELECT RAISE(ABORT, 'locked'); END")
+        RunAsAdministrator(Of Form1)(Sub(f)
+                Dim list = Ctl(Of ListView)(f, "ListView1")
+                list.Items(0).Selected = True
+                list.Items(2).Selected = True
+                Ctl(Of Button)(f, "Button3").PerformClick()
+                Assert.Equal({"5.1", "5.0"}, Items(f))
+            End Sub, d.Answer(DialogResult.Yes), d.Ok, d.Ok)
+        Assert.Equal(2, d.Texts.Where(Function(t) t.StartsWith("次のエラーが発生したため削除できません。")).Count())
+        Assert.True(OnServer(5, 1))
+        Assert.Empty(Rows(db, "SELECT * FROM m_file_info WHERE file_no = 7", "file_no"))
     End Sub
 End Class
