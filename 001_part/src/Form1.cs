@@ -115,7 +115,10 @@ namespace ファイル情報デフラグ
                             // An empty table, or no number above i, ends the loop, and that counts
                             // as a normal finish.
                             if (!RS.Read())
+                            {
+                                RS.Close();
                                 break;
+                            }
 
                             W_file_no = Conversions.ToLong(RS["file_no"]);
 
@@ -150,7 +153,10 @@ namespace ファイル情報デフラグ
 
                             //停止ボタン Flag確認
                             if (!TEISHI_Flag)
+                            {
+                                RS.Close();
                                 break;
+                            }
 
                             RS.Close();
                         }
