@@ -1,6 +1,5 @@
 namespace 初期設定
 {
-    [global::Microsoft.VisualBasic.CompilerServices.DesignerGenerated()]
     public partial class Form1
     {
 
@@ -35,16 +34,25 @@ namespace 初期設定
             Label1 = new System.Windows.Forms.Label();
             TextBox1 = new System.Windows.Forms.TextBox();
             Button1 = new System.Windows.Forms.Button();
+            Button1.Click += new System.EventHandler(Button1_Click);
             Button2 = new System.Windows.Forms.Button();
+            Button2.Click += new System.EventHandler(Button2_Click);
             Button3 = new System.Windows.Forms.Button();
+            Button3.Click += new System.EventHandler(Button3_Click);
             Button6 = new System.Windows.Forms.Button();
+            Button6.Click += new System.EventHandler(Button6_Click);
             Button5 = new System.Windows.Forms.Button();
+            Button5.Click += new System.EventHandler(Button5_Click);
             Button4 = new System.Windows.Forms.Button();
+            Button4.Click += new System.EventHandler(Button4_Click);
             Button7 = new System.Windows.Forms.Button();
+            Button7.Click += new System.EventHandler(Button7_Click);
             TextBox2 = new System.Windows.Forms.TextBox();
             Label2 = new System.Windows.Forms.Label();
             Button9 = new System.Windows.Forms.Button();
+            Button9.Click += new System.EventHandler(Button9_Click);
             Button8 = new System.Windows.Forms.Button();
+            Button8.Click += new System.EventHandler(Button8_Click);
             FolderBrowserDialog1 = new System.Windows.Forms.FolderBrowserDialog();
             SuspendLayout();
             // 
@@ -192,269 +200,17 @@ namespace 初期設定
         internal virtual System.Windows.Forms.OpenFileDialog OpenFileDialog1 { get; set; }
         internal virtual System.Windows.Forms.Label Label1 { get; set; }
         internal virtual System.Windows.Forms.TextBox TextBox1 { get; set; }
-        private System.Windows.Forms.Button _Button1;
-
-        internal virtual System.Windows.Forms.Button Button1
-        {
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            get
-            {
-                return _Button1;
-            }
-
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            set
-            {
-                var _Button1_Click_delegate = new System.EventHandler(Button1_Click);
-                if (_Button1 != null)
-                {
-                    _Button1.Click -= _Button1_Click_delegate;
-                }
-
-                _Button1 = value;
-                if (_Button1 != null)
-                {
-                    _Button1.Click += _Button1_Click_delegate;
-                }
-            }
-        }
-
-        private System.Windows.Forms.Button _Button2;
-
-        internal virtual System.Windows.Forms.Button Button2
-        {
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            get
-            {
-                return _Button2;
-            }
-
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            set
-            {
-                var _Button2_Click_delegate = new System.EventHandler(Button2_Click);
-                if (_Button2 != null)
-                {
-                    _Button2.Click -= _Button2_Click_delegate;
-                }
-
-                _Button2 = value;
-                if (_Button2 != null)
-                {
-                    _Button2.Click += _Button2_Click_delegate;
-                }
-            }
-        }
-
-        private System.Windows.Forms.Button _Button3;
-
-        internal virtual System.Windows.Forms.Button Button3
-        {
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            get
-            {
-                return _Button3;
-            }
-
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            set
-            {
-                var _Button3_Click_delegate = new System.EventHandler(Button3_Click);
-                if (_Button3 != null)
-                {
-                    _Button3.Click -= _Button3_Click_delegate;
-                }
-
-                _Button3 = value;
-                if (_Button3 != null)
-                {
-                    _Button3.Click += _Button3_Click_delegate;
-                }
-            }
-        }
-
-        private System.Windows.Forms.Button _Button6;
-
-        internal virtual System.Windows.Forms.Button Button6
-        {
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            get
-            {
-                return _Button6;
-            }
-
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            set
-            {
-                var _Button6_Click_delegate = new System.EventHandler(Button6_Click);
-                if (_Button6 != null)
-                {
-                    _Button6.Click -= _Button6_Click_delegate;
-                }
-
-                _Button6 = value;
-                if (_Button6 != null)
-                {
-                    _Button6.Click += _Button6_Click_delegate;
-                }
-            }
-        }
-
-        private System.Windows.Forms.Button _Button5;
-
-        internal virtual System.Windows.Forms.Button Button5
-        {
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            get
-            {
-                return _Button5;
-            }
-
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            set
-            {
-                var _Button5_Click_delegate = new System.EventHandler(Button5_Click);
-                if (_Button5 != null)
-                {
-                    _Button5.Click -= _Button5_Click_delegate;
-                }
-
-                _Button5 = value;
-                if (_Button5 != null)
-                {
-                    _Button5.Click += _Button5_Click_delegate;
-                }
-            }
-        }
-
-        private System.Windows.Forms.Button _Button4;
-
-        internal virtual System.Windows.Forms.Button Button4
-        {
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            get
-            {
-                return _Button4;
-            }
-
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            set
-            {
-                var _Button4_Click_delegate = new System.EventHandler(Button4_Click);
-                if (_Button4 != null)
-                {
-                    _Button4.Click -= _Button4_Click_delegate;
-                }
-
-                _Button4 = value;
-                if (_Button4 != null)
-                {
-                    _Button4.Click += _Button4_Click_delegate;
-                }
-            }
-        }
-
-        private System.Windows.Forms.Button _Button7;
-
-        internal virtual System.Windows.Forms.Button Button7
-        {
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            get
-            {
-                return _Button7;
-            }
-
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            set
-            {
-                var _Button7_Click_delegate = new System.EventHandler(Button7_Click);
-                if (_Button7 != null)
-                {
-                    _Button7.Click -= _Button7_Click_delegate;
-                }
-
-                _Button7 = value;
-                if (_Button7 != null)
-                {
-                    _Button7.Click += _Button7_Click_delegate;
-                }
-            }
-        }
-
+        internal virtual System.Windows.Forms.Button Button1 { get; set; }
+        internal virtual System.Windows.Forms.Button Button2 { get; set; }
+        internal virtual System.Windows.Forms.Button Button3 { get; set; }
+        internal virtual System.Windows.Forms.Button Button6 { get; set; }
+        internal virtual System.Windows.Forms.Button Button5 { get; set; }
+        internal virtual System.Windows.Forms.Button Button4 { get; set; }
+        internal virtual System.Windows.Forms.Button Button7 { get; set; }
         internal virtual System.Windows.Forms.TextBox TextBox2 { get; set; }
         internal virtual System.Windows.Forms.Label Label2 { get; set; }
-        private System.Windows.Forms.Button _Button9;
-
-        internal virtual System.Windows.Forms.Button Button9
-        {
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            get
-            {
-                return _Button9;
-            }
-
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            set
-            {
-                var _Button9_Click_delegate = new System.EventHandler(Button9_Click);
-                if (_Button9 != null)
-                {
-                    _Button9.Click -= _Button9_Click_delegate;
-                }
-
-                _Button9 = value;
-                if (_Button9 != null)
-                {
-                    _Button9.Click += _Button9_Click_delegate;
-                }
-            }
-        }
-
-        private System.Windows.Forms.Button _Button8;
-
-        internal virtual System.Windows.Forms.Button Button8
-        {
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            get
-            {
-                return _Button8;
-            }
-
-            [System.Diagnostics.DebuggerNonUserCode()]
-            [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            set
-            {
-                var _Button8_Click_delegate = new System.EventHandler(Button8_Click);
-                if (_Button8 != null)
-                {
-                    _Button8.Click -= _Button8_Click_delegate;
-                }
-
-                _Button8 = value;
-                if (_Button8 != null)
-                {
-                    _Button8.Click += _Button8_Click_delegate;
-                }
-            }
-        }
-
+        internal virtual System.Windows.Forms.Button Button9 { get; set; }
+        internal virtual System.Windows.Forms.Button Button8 { get; set; }
         internal virtual System.Windows.Forms.FolderBrowserDialog FolderBrowserDialog1 { get; set; }
     }
 }

@@ -1,5 +1,4 @@
 using System.Windows.Forms;
-using Microsoft.VisualBasic;
 using Microsoft.Win32;
 
 namespace 初期設定
@@ -48,8 +47,7 @@ namespace 初期設定
             Button8.Enabled = false;
             Button9.Enabled = false;
             // If the key does not exist yet, only the two file pickers stay usable.
-            RegistryKey regKey = Registry.CurrentUser;
-            regKey = regKey.OpenSubKey(@"software\jalmetra\ファイル管理システム：ローカル");
+            RegistryKey regKey = Registry.CurrentUser.OpenSubKey(@"software\jalmetra\ファイル管理システム：ローカル");
             if (regKey != null)
             {
                 // A missing value casts to null, which the TextBox shows as empty.

@@ -1,5 +1,3 @@
-using Microsoft.VisualBasic.CompilerServices;
-
 namespace 初期設定
 {
     internal static class Module1
@@ -14,8 +12,7 @@ namespace 初期設定
         public static string EC_password(string sourceString, string password)
         {
             var rijndael = new System.Security.Cryptography.RijndaelManaged();
-            // These one-byte arrays are only placeholders; the out parameters replace them.
-            byte[] key = new byte[1], iv = new byte[1];
+            byte[] key, iv;
 
             // パスワードから共有キーと初期化ベクトルを作成
             GenerateKeyFromPassword(password, rijndael.KeySize, out key, rijndael.BlockSize, out iv);
@@ -43,7 +40,7 @@ namespace 初期設定
         public static string DC_password(string sourceString, string password)
         {
             var rijndael = new System.Security.Cryptography.RijndaelManaged();
-            byte[] key = new byte[1], iv = new byte[1];
+            byte[] key, iv;
 
             // パスワードから共有キーと初期化ベクトルを作成
             GenerateKeyFromPassword(password, rijndael.KeySize, out key, rijndael.BlockSize, out iv);
