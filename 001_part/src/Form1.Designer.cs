@@ -1,6 +1,5 @@
 namespace ファイル情報デフラグ
 {
-    [global::Microsoft.VisualBasic.CompilerServices.DesignerGenerated()]
     public partial class Form1 : global::System.Windows.Forms.Form
     {
     
@@ -79,10 +78,10 @@ namespace ファイル情報デフラグ
             this.PerformLayout();
         }
 
-        internal virtual global::System.Windows.Forms.Button Button1 { get; [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.Synchronized)] set; }
+        internal virtual global::System.Windows.Forms.Button Button1 { get; set; }
 
-        internal virtual global::System.Windows.Forms.Label Label1 { get; [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.Synchronized)] set; }
+        internal virtual global::System.Windows.Forms.Label Label1 { get; set; }
 
-        internal virtual global::System.Windows.Forms.Button Button2 { get; [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.Synchronized)] set; }
+        internal virtual global::System.Windows.Forms.Button Button2 { get; set; }
     }
 }

@@ -1,6 +1,5 @@
 namespace ファイル情報デフラグ
 {
-    [global::Microsoft.VisualBasic.CompilerServices.DesignerGenerated()]
     public partial class Form2
     {
         [global::System.Diagnostics.DebuggerNonUserCode()]

@@ -136,7 +136,7 @@ namespace ファイル情報デフラグ.My
                     {
                         return new T();
                     }
-                    catch (System.Reflection.TargetInvocationException ex) when (SetProjectError((System.Exception)ex) && (ex.InnerException != null))
+                    catch (System.Reflection.TargetInvocationException ex) when (SetProjectError(ex) && (ex.InnerException != null))
                     {
                         throw new System.InvalidOperationException(Microsoft.VisualBasic.CompilerServices.Utils.GetResourceString("WinForms_SeeInnerException", new string[] { ex.InnerException.Message }), ex.InnerException);
                     }
