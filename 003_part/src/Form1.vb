@@ -166,7 +166,6 @@ Public Class Form1
             Try
                 ' FTP_URL is joined with no separator, so it must end with "/".
                 Dim uri As New Uri(FTP_URL & SV_file_save)
-                Dim S2File As String = SvFile
 
                 ' Ftp接続オブジェクトの作成
                 Dim ftpReq As FtpWebRequest = _
@@ -185,7 +184,7 @@ Public Class Form1
                 ' 受信したデータ
                 Dim resStrem As Stream = ftpRes.GetResponseStream()
                 'ダウンロードファイルの書き込み先ストリーム(FileStream)を用意する
-                Using fileStrem As New FileStream(S2File, FileMode.Create, FileAccess.Write)
+                Using fileStrem As New FileStream(SvFile, FileMode.Create, FileAccess.Write)
 
                     'データをダウンロードする
                     Dim readSize As Integer
