@@ -71,7 +71,6 @@ Public Class Form1
 
             '   グループコンボボックス作成
             CMD = Cn.CreateCommand
-            CMD = Cn.CreateCommand
             stSQL = "SELECT m_group.group_no,m_group.group_name "
             stSQL = stSQL & " FROM m_group "
             ' Non-admins ("0") see only the groups they belong to, while admins see every group.
@@ -601,7 +600,7 @@ Public Class Form1
         SCMD.CommandText = _
         "INSERT INTO m_folder_info(folder_no,p_folder_no,folder_name,group_no,del_flag)" _
         & " VALUES (" & CStr(NewFlNO) & ",@p_folder_no,N'新しいファルダ','000',0)"
-        SCMD.Parameters.AddWithValue("@p_folder_no", CStr(TreeView1.SelectedNode.Name))
+        SCMD.Parameters.AddWithValue("@p_folder_no", TreeView1.SelectedNode.Name)
         Try
             SCMD.ExecuteNonQuery()
         Catch ex As Exception
@@ -648,10 +647,10 @@ Public Class Form1
             SQL_STR = "del_flag = 1 "
         End If
 
-        Dim ART As String = String.Empty
+        Dim group_no As String = String.Empty
         ' ComboBox1 must have an item selected. Its ItemCode becomes group_no, where "000" means
         ' all users.
-        ART = CType(Me.ComboBox1.SelectedItem, ComboItem).ItemCode
+        group_no = CType(Me.ComboBox1.SelectedItem, ComboItem).ItemCode
 
         '   データベース追加（アイテム管理）
         SCMD = Cn.CreateCommand
@@ -672,7 +671,7 @@ Public Class Form1
             & " WHERE folder_no = @folder_no"
         SCMD.Parameters.AddWithValue("@p_folder_no", p_folder_no)
         SCMD.Parameters.AddWithValue("@folder_name", TextBox3.Text)
-        SCMD.Parameters.AddWithValue("@group_no", If(ART, String.Empty))
+        SCMD.Parameters.AddWithValue("@group_no", If(group_no, String.Empty))
         SCMD.Parameters.AddWithValue("@folder_no", TreeView1.SelectedNode.Name)
 
         Try
@@ -1006,14 +1005,12 @@ Public Class Form1
         DR = SK.ExecuteReader()
         DR.Read()
         SK.Dispose()
-        Dim FTP_Dir As String
-        Dim FTP_FileName As String
+        Dim FTP_SaveName As String
 
-        FTP_Dir = DR("file_save").ToString
+        FTP_SaveName = DR("file_save").ToString
         DR.Close()
-        FTP_FileName = full_filename
 
-        Dim FTP_Req As System.Net.FtpWebRequest = CType(System.Net.WebRequest.Create(New Uri(FTP_URL & FTP_Dir)), System.Net.FtpWebRequest)
+        Dim FTP_Req As System.Net.FtpWebRequest = CType(System.Net.WebRequest.Create(New Uri(FTP_URL & FTP_SaveName)), System.Net.FtpWebRequest)
         FTP_Req.Credentials = New System.Net.NetworkCredential(FTP_USER, FTP_PASSWORD)
 
         FTP_Req.Method = System.Net.WebRequestMethods.Ftp.UploadFile            ' アップロード
@@ -1024,7 +1021,7 @@ Public Class Form1
         FTP_Req.UseBinary = True
         FTP_Req.UsePassive = False
 
-        Dim fl_up As New IO.FileInfo(FTP_FileName)
+        Dim fl_up As New IO.FileInfo(full_filename)
         len = fl_up.Length
 
         ' アップロード開始
@@ -1032,7 +1029,7 @@ Public Class Form1
         ProgressBar1.Value = 0
         Try
             Dim stream As IO.Stream = FTP_Req.GetRequestStream
-            Using srcStream As New IO.FileStream(FTP_FileName, IO.FileMode.Open, IO.FileAccess.Read)
+            Using srcStream As New IO.FileStream(full_filename, IO.FileMode.Open, IO.FileAccess.Read)
                 ' Data is copied in 1 KB blocks so the progress bar updates as it goes.
                 Dim buffer(1023) As Byte
                 Do
@@ -1152,7 +1149,6 @@ Public Class Form1
     '   ファイルダウンロード処理
     '--------------------------------------------------------------------------
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim in_name As String                       ' 入力
         Dim out_name As String                      ' 出力
         SaveFileDialog1.FileName = ListView1.SelectedItems(0).SubItems(3).Text
 
@@ -1160,7 +1156,6 @@ Public Class Form1
             out_name = SaveFileDialog1.FileName
             Try
                 Dim FTP_URI As New Uri(FTP_URL & SV_file_save)
-                in_name = out_name
 
                 Dim FTP_Req As System.Net.FtpWebRequest = CType(System.Net.WebRequest.Create(FTP_URI), System.Net.FtpWebRequest)
                 FTP_Req.Credentials = New System.Net.NetworkCredential(FTP_USER, FTP_PASSWORD)
@@ -1172,7 +1167,7 @@ Public Class Form1
                 Dim FTPRes As System.Net.FtpWebResponse = CType(FTP_Req.GetResponse(), System.Net.FtpWebResponse)
                 Dim strm As System.IO.Stream = FTPRes.GetResponseStream()
                 ' FileMode.Create overwrites an existing file at the chosen path.
-                Using stream As New IO.FileStream(in_name, IO.FileMode.Create, IO.FileAccess.Write)
+                Using stream As New IO.FileStream(out_name, IO.FileMode.Create, IO.FileAccess.Write)
                     Dim buffer(1023) As Byte
 
                     ' ダウンロード開始
