@@ -31,10 +31,10 @@ Public Class Form1
             End If
 
 
-            Dim CmD As SqlCommand = Cn.CreateCommand()
-            CmD.CommandText = "SELECT * FROM m_group"
-            sr = CmD.ExecuteReader
-            CmD.Dispose()
+            Dim Cmd As SqlCommand = Cn.CreateCommand()
+            Cmd.CommandText = "SELECT * FROM m_group"
+            sr = Cmd.ExecuteReader
+            Cmd.Dispose()
 
             While sr.Read
                 ComboBox1.Items.Add(New ComboItem(sr("group_name").ToString, sr("group_no").ToString))
@@ -53,12 +53,11 @@ Public Class Form1
             ListView2.Columns.Add("名前", 200)
             ListView2.Columns.Add("ユーザ名", 100)
 
-            Dim cmD2 As SqlCommand = Cn.CreateCommand
-            cmD2.CommandText = "SELECT * FROM m_user "
-            sr = cmD2.ExecuteReader
-            cmD2.Dispose()
+            Dim Cmd2 As SqlCommand = Cn.CreateCommand
+            Cmd2.CommandText = "SELECT * FROM m_user "
+            sr = Cmd2.ExecuteReader
+            Cmd2.Dispose()
 
-            Dim key As String = String.Empty
             ListView2.Items.Clear()
             ListView2.BeginUpdate()
             While sr.Read
@@ -95,22 +94,22 @@ Public Class Form1
         ListView1.Items.Clear()
 
         Dim sr As SqlDataReader
-        Dim CmD As SqlCommand = Cn.CreateCommand
-        CmD.CommandText = "SELECT * FROM tbl_group WHERE group_no = @group_no"
-        CmD.Parameters.AddWithValue("@group_no", key)
-        sr = CmD.ExecuteReader
+        Dim Cmd As SqlCommand = Cn.CreateCommand
+        Cmd.CommandText = "SELECT * FROM tbl_group WHERE group_no = @group_no"
+        Cmd.Parameters.AddWithValue("@group_no", key)
+        sr = Cmd.ExecuteReader
         If sr.Read = False Then
-            CmD.Dispose()
+            Cmd.Dispose()
             sr.Close()
             Exit Sub
         End If
 
-        CmD.Dispose()
+        Cmd.Dispose()
         sr.Close()
-        CmD.CommandText = "SELECT m_user.user_no, m_user.user_name FROM tbl_group INNER JOIN m_user ON  m_user.user_no = tbl_group.user_no " _
+        Cmd.CommandText = "SELECT m_user.user_no, m_user.user_name FROM tbl_group INNER JOIN m_user ON  m_user.user_no = tbl_group.user_no " _
             & " WHERE group_no = @group_no" & " ORDER BY user_no "
-        sr = CmD.ExecuteReader
-        CmD.Dispose()
+        sr = Cmd.ExecuteReader
+        Cmd.Dispose()
         Dim i As Integer
 
         Do While sr.Read
@@ -155,7 +154,7 @@ Public Class Form1
         Dim name As String = ListView2.SelectedItems(0).SubItems(1).Text
         ListView1.Items.Add(no2, ListView1.Items.Count - 1)
 
-        ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(name).ToString()
+        ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(name)
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
@@ -163,24 +162,24 @@ Public Class Form1
 
         key = CType(ComboBox1.SelectedItem, ComboItem).ItemCode
 
-        Dim CmD As SqlCommand = Cn.CreateCommand
-        CmD.CommandText = "DELETE FROM tbl_group WHERE group_no = @group_no"
-        CmD.Parameters.AddWithValue("@group_no", key)
-        CmD.ExecuteNonQuery()
+        Dim Cmd As SqlCommand = Cn.CreateCommand
+        Cmd.CommandText = "DELETE FROM tbl_group WHERE group_no = @group_no"
+        Cmd.Parameters.AddWithValue("@group_no", key)
+        Cmd.ExecuteNonQuery()
 
         Dim no2 As String = String.Empty
         Dim i As Integer
         For i = 0 To ListView1.Items.Count - 1
             no2 = ListView1.Items(i).SubItems(0).Text
-            CmD.CommandText = "INSERT INTO tbl_group(group_no,user_no) " & _
+            Cmd.CommandText = "INSERT INTO tbl_group(group_no,user_no) " & _
                 "VALUES (@group_no,@user_no)"
-            CmD.Parameters.Clear()
-            CmD.Parameters.AddWithValue("@group_no", key)
-            CmD.Parameters.AddWithValue("@user_no", no2)
-            CmD.ExecuteNonQuery()
+            Cmd.Parameters.Clear()
+            Cmd.Parameters.AddWithValue("@group_no", key)
+            Cmd.Parameters.AddWithValue("@user_no", no2)
+            Cmd.ExecuteNonQuery()
         Next
 
-        CmD.Dispose()
+        Cmd.Dispose()
         MessageBox.Show("登録しました。", "ユーザグループ登録")
         Button3.Enabled = False
         Button2.Enabled = False

@@ -17,13 +17,13 @@ Public Class Form2
         strSql = strSql & " AND login_password = @login_password "
 
 
-        Dim CmD As SqlCommand = Cn.CreateCommand
-        CmD.CommandText = strSql
-        CmD.Parameters.AddWithValue("@login_name", TextBox1.Text)
-        CmD.Parameters.AddWithValue("@login_password", EC_password(TextBox2.Text, "a1b2c3d4e5f6g7"))
-        sr = CmD.ExecuteReader
+        Dim Cmd As SqlCommand = Cn.CreateCommand
+        Cmd.CommandText = strSql
+        Cmd.Parameters.AddWithValue("@login_name", TextBox1.Text)
+        Cmd.Parameters.AddWithValue("@login_password", EC_password(TextBox2.Text, "a1b2c3d4e5f6g7"))
+        sr = Cmd.ExecuteReader
 
-        CmD.Dispose()
+        Cmd.Dispose()
         If sr.Read = False Then
             sr.Close()
             Form1.ReturnDialog = False
